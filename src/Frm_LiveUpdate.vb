@@ -605,8 +605,8 @@ Friend Class Frm_LiveUpdate
                 For Each node As XmlNode In nodeList
                     ' The path keeps the drive of the source folder. For "D:\Upd\2604" and
                     ' DirectoryPath "\eTDS\Data", this gives "D:\eTDS\Data".
-                    If Not Directory.Exists(Mid(fpath, 1, InStr(fpath, ":", CompareMethod.Text)) & node.Attributes.Item("DirectoryPath").Value) Then
-                        Directory.CreateDirectory(Mid(fpath, 1, InStr(fpath, ":", CompareMethod.Text)) & node.Attributes.Item("DirectoryPath").Value)
+                    If Not Directory.Exists(Mid(fpath, 1, InStr(fpath, ":", CompareMethod.Text)) & node.Attributes("DirectoryPath").Value) Then
+                        Directory.CreateDirectory(Mid(fpath, 1, InStr(fpath, ":", CompareMethod.Text)) & node.Attributes("DirectoryPath").Value)
                     End If
                 Next
                 Dim nodeList1 As XmlNodeList = xmldoc.SelectNodes("BaseVersion/ProductName/VersionNumber/PerformAction/ExeFile/Exe")
@@ -621,15 +621,15 @@ Friend Class Frm_LiveUpdate
                         ProgressBar1.Value = 1
                         ProgressBar1.Refresh()
                     End If
-                    If node.Attributes.Item("SourceDirectory").Value <> "" Then
-                        s = node.Attributes.Item("SourceDirectory").Value
+                    If node.Attributes("SourceDirectory").Value <> "" Then
+                        s = node.Attributes("SourceDirectory").Value
                         s = My.Application.Info.DirectoryPath & s
                         Dim sList(), dataSVersion As String
                         Dim nodeListnew As XmlNodeList = xmldoc.SelectNodes("BaseVersion/ProductName/VersionNumber")
                         dataSVersion = ""
                         ' The ID of the last VersionNumber node is used to cut the source path.
                         For Each node1 As XmlNode In nodeListnew
-                            dataSVersion = node1.Attributes.Item("ID").Value
+                            dataSVersion = node1.Attributes("ID").Value
                         Next
                         ' Keeps the path after "<ID>\". For ID 2604 and
                         ' "C:\App\Downloads\2604\bin\a.exe", this gives "bin\a.exe". If the ID is
@@ -662,7 +662,7 @@ Friend Class Frm_LiveUpdate
 
                             End Try
                         End If
-                        If node.Attributes.Item("Type").Value = "LiveUpdate" Then
+                        If node.Attributes("Type").Value = "LiveUpdate" Then
 
                             If parameterstring = "" Then
                                 MsgBox("Service Pack needs to restart. Run Service Pack again to verify if all updates have been applied.", MsgBoxStyle.Information)
@@ -687,10 +687,10 @@ Friend Class Frm_LiveUpdate
                         ProgressBar1.Refresh()
                     End If
                     ' An entry is applied only when both its source and its destination are given.
-                    If node.Attributes.Item("SourceDirectory").Value <> "" And node.Attributes.Item("DestinationDirectory").Value <> "" Then
-                        s = node.Attributes.Item("SourceDirectory").Value
+                    If node.Attributes("SourceDirectory").Value <> "" And node.Attributes("DestinationDirectory").Value <> "" Then
+                        s = node.Attributes("SourceDirectory").Value
                         s = My.Application.Info.DirectoryPath.ToString() & s
-                        dpath = node.Attributes.Item("DestinationDirectory").Value
+                        dpath = node.Attributes("DestinationDirectory").Value
                         dpath = GlobalDestinationPath & dpath
                         If Not Directory.Exists(System.IO.Path.GetDirectoryName(dpath)) Then
                             Directory.CreateDirectory(System.IO.Path.GetDirectoryName(dpath))
@@ -698,17 +698,17 @@ Friend Class Frm_LiveUpdate
                         ' The current destination file is copied to OldFileName before the new
                         ' file overwrites it, so this must run first. If the destination does not
                         ' exist yet, the copy throws and is ignored.
-                        If node.Attributes.Item("OldFileName").Value <> "" Then
+                        If node.Attributes("OldFileName").Value <> "" Then
                             Try
-                                If System.IO.File.Exists(GlobalDestinationPath & node.Attributes.Item("OldFileName").Value) Then
-                                    Dim fsl As FileInfo = New FileInfo(GlobalDestinationPath & node.Attributes.Item("OldFileName").Value)
+                                If System.IO.File.Exists(GlobalDestinationPath & node.Attributes("OldFileName").Value) Then
+                                    Dim fsl As FileInfo = New FileInfo(GlobalDestinationPath & node.Attributes("OldFileName").Value)
                                     fsl.Attributes = FileAttributes.Normal
-                                    File.Delete(GlobalDestinationPath & node.Attributes.Item("OldFileName").Value)
+                                    File.Delete(GlobalDestinationPath & node.Attributes("OldFileName").Value)
                                 End If
-                                File.Copy(dpath, GlobalDestinationPath & node.Attributes.Item("OldFileName").Value, True)
+                                File.Copy(dpath, GlobalDestinationPath & node.Attributes("OldFileName").Value, True)
                             Catch ex As Exception
                                 Try
-                                    File.Copy(dpath, GlobalDestinationPath & node.Attributes.Item("OldFileName").Value, True)
+                                    File.Copy(dpath, GlobalDestinationPath & node.Attributes("OldFileName").Value, True)
                                 Catch ex1 As Exception
 
                                 End Try
@@ -752,15 +752,15 @@ Friend Class Frm_LiveUpdate
                         ' Delete before insert keeps one row per ID when a folder is applied
                         ' again.
                         OleDbCmd = New OleDbCommand("Delete from etdsLiveUpdate where LiveUpdateNo=?", ConnectionObj)
-                        OleDbCmd.Parameters.AddWithValue("@LiveUpdateNo", node.Attributes.Item("ID").Value)
+                        OleDbCmd.Parameters.AddWithValue("@LiveUpdateNo", node.Attributes("ID").Value)
                         OleDbCmd.ExecuteNonQuery()
 
 
                         ' The parameters must be added in the same order as the "?" placeholders.
                         OleDbCmd = New OleDbCommand("insert into etdsLiveUpdate(LiveUpdateNo,Description,DateOfLiveUpdate) values (?,?,?)", ConnectionObj)
-                        OleDbCmd.Parameters.AddWithValue("@LiveUpdateNo", node.Attributes.Item("ID").Value)
-                        OleDbCmd.Parameters.AddWithValue("@Description", node.Attributes.Item("Description").Value)
-                        OleDbCmd.Parameters.AddWithValue("@DateOfLiveUpdate", node.Attributes.Item("DateOfLiveUpdate").Value)
+                        OleDbCmd.Parameters.AddWithValue("@LiveUpdateNo", node.Attributes("ID").Value)
+                        OleDbCmd.Parameters.AddWithValue("@Description", node.Attributes("Description").Value)
+                        OleDbCmd.Parameters.AddWithValue("@DateOfLiveUpdate", node.Attributes("DateOfLiveUpdate").Value)
                         OleDbCmd.ExecuteNonQuery()
                         WriteDataToFile("QueryExecuted")
                     Next

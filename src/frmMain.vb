@@ -83,7 +83,6 @@ Friend Class frmMain
         Try
             ' The uninstaller is only started, not waited on. Its failures are ignored.
             UnInstallSyncronizationService(Path.GetDirectoryName(FullPath))
-            Me.Visible = False
 
             If Len(Trim(FullPath)) = 0 Then
                 If parameterstring = "" Then
@@ -130,6 +129,7 @@ Friend Class frmMain
                 Next
             End If
 
+            Me.Visible = False
             Command2.Enabled = False
             cmdBrows.Enabled = False
             Dim g_Path As String
@@ -259,7 +259,7 @@ StartHere:
                 Dim fpath = System.IO.Directory.Exists(ppth)
                 If fpath = True Then
                     PathNotFound = True
-                    FullPath = ppth
+                    FullPath = Replace(ppth, "bin\Debug", "")
                     If parameterstring <> "" Then
                         parameterstring = ppth
                     End If
