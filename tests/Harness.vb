@@ -64,6 +64,12 @@ Public Class Machine
         End Using
     End Function
 
+    ''' <summary>Starts a process named eTDS2012, as the running main application.</summary>
+    Public Function StartMainApplication() As Process
+        IO.File.Copy("/bin/sleep", Path.Combine(Root, "eTDS2012"))
+        Return Diagnostics.Process.Start(Path.Combine(Root, "eTDS2012"), "60")
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Directory.Delete(Root, True)
     End Sub
