@@ -24,6 +24,8 @@ Public Class Machine
         Next
         My.Computer.FileSystem.CopyDirectory(Path.Combine(built, "Updates"), Path.Combine(App, "Updates"))
         Start(Path.Combine(built, "SampleInstall.exe"), Install)
+        ' The sample service pack makes its folders (MDir) under /tmp/Valrelix.
+        If Directory.Exists("/tmp/Valrelix") Then Directory.Delete("/tmp/Valrelix", True)
     End Sub
 
     ''' <summary>Runs the program under the driver, with the argument if one is given.</summary>
