@@ -590,7 +590,8 @@ Friend Class Frm_LiveUpdate
             connection.Open()
 
             enumValue = command.ExecuteScalar
-            For Each folder As String In My.Computer.FileSystem.GetDirectories(sglobalSourcePath)
+            ' Folders are applied in name (version) order, since the listing's own order is not defined.
+            For Each folder As String In My.Computer.FileSystem.GetDirectories(sglobalSourcePath).OrderBy(Function(f) f, StringComparer.Ordinal)
                 fpath = folder
                 configFile = fpath & "\eTDSLiveUpdate.xml"
                 Dim difiList As New IO.DirectoryInfo(folder)

@@ -153,6 +153,7 @@ Friend Class frmMain
             ' return.
             If parameterstring = "" Then
                 Frm_LiveUpdate.ShowDialog()
+                Me.Visible = True
             Else
                 Frm_LiveUpdate.Show()
             End If

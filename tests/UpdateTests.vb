@@ -111,6 +111,28 @@ Public Class UpdateTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub TheFoldersAreAppliedInVersionOrder()
+        Using m As New Machine()
+            Dim updates = Path.Combine(m.App, "Updates")
+            Directory.Delete(Path.Combine(updates, "VerUpdate"), True)
+            For Each version In {2604, 2602, 2605, 2601, 2603}
+                Dim folder = Path.Combine(updates, "VerUpdate", CStr(version))
+                Directory.CreateDirectory(Path.Combine(folder, "bin", "Debug"))
+                IO.File.WriteAllText(Path.Combine(folder, "bin", "Debug", "rates.txt"), "rates " & version)
+                IO.File.WriteAllText(Path.Combine(folder, "eTDSLiveUpdate.xml"), "<BaseVersion><ProductName><VersionNumber ID=""" & version & """ Description=""Rates " & version & """ DateOfLiveUpdate=""15/12/2026""><PerformAction><File>" &
+                    "<FileSpecifications SourceDirectory=""\Updates\VerUpdate\" & version & "\bin\Debug\rates.txt"" DestinationDirectory=""\bin\Debug\Data\rates.txt"" OldFileName=""\bin\Debug\Data\rates_" & version - 1 & ".txt"" />" &
+                    "</File></PerformAction></VersionNumber></ProductName></BaseVersion>")
+            Next
+            IO.File.WriteAllText(Path.Combine(updates, "Base2012eTDSVer.txt"), String.Join(vbCrLf, Enumerable.Range(2601, 5).Select(Function(v) v & ";Rates " & v)))
+            m.Run("", m.Debug)
+            Assert.Equal("rates 2605", IO.File.ReadAllText(Path.Combine(m.Debug, "Data", "rates.txt")))
+            Assert.Equal("rates 2604", IO.File.ReadAllText(Path.Combine(m.Debug, "Data", "rates_2604.txt")))
+            Assert.Equal("rates 2601", IO.File.ReadAllText(Path.Combine(m.Debug, "Data", "rates_2601.txt")))
+            Assert.Equal("2600;2601;2602;2603;2604;2605", m.Sql("SELECT LiveUpdateNo FROM etdsLiveUpdate ORDER BY LiveUpdateNo"))
+        End Using
+    End Sub
+
     Private Sub AssertApplied(ByVal m As Machine)
         Dim payload = Path.Combine(m.App, "Updates", "VerUpdate")
         Assert.Equal(Rows, m.Sql("SELECT * FROM etdsLiveUpdate ORDER BY LiveUpdateNo"))

@@ -40,11 +40,13 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub AnEmptyBaseVersionTableAsksToBrowse()
+    Public Sub AnEmptyBaseVersionTableAsksToBrowseInTheFirstWindowAgain()
         Using m As New Machine()
             m.Sql("DELETE FROM BaseVersion")
-            m.Run("frmMain.Command2,quit")
+            m.Run("frmMain.Command2,frmMain.cmdBrows,browse:" & m.Root & ",frmMain.Text1?,frmMain.Command3")
             Assert.Contains("MsgBox: Unable to find the Application. Please Browse the Application", m.Output)
+            Assert.Contains("Found in = " & m.Root & "\eTDS2012.exe", m.Output)
+            Assert.Equal(0, m.ExitCode)
         End Using
     End Sub
 
