@@ -428,14 +428,15 @@ Friend Class Frm_LiveUpdate
 
             Dim sInput As String
 
-            sInput = sr.ReadToEnd()
+            sInput = sr.ReadToEnd().TrimEnd(ControlChars.Cr, ControlChars.Lf)
+            sr.Close()
             Me.Cursor = Cursors.Default
             If Len(sInput) = 0 Then
                 ibtnState = 10
                 Call Set_BtnState()
             Else
-                ' Every line must contain ";". A line without it, including an empty line after a
-                ' trailing CRLF, gives Mid a negative length and throws.
+                ' Every line must contain ";". A line without it gives Mid a negative length and
+                ' throws; line breaks at the end of the file are dropped when it is read.
                 sCurVerString = Split(sInput, vbCrLf)
 
                 Dim bFirstFlag As Boolean = False
@@ -590,6 +591,7 @@ Friend Class Frm_LiveUpdate
             connection.Open()
 
             enumValue = command.ExecuteScalar
+            connection.Close()
             ' Folders are applied in name (version) order, since the listing's own order is not defined.
             For Each folder As String In My.Computer.FileSystem.GetDirectories(sglobalSourcePath).OrderBy(Function(f) f, StringComparer.Ordinal)
                 fpath = folder
@@ -640,11 +642,11 @@ Friend Class Frm_LiveUpdate
 
                         If Not System.IO.File.Exists(GlobalDestinationPath & "\" & sList(1)) Then
                             Try
-                                ' Copy failures are swallowed, and the update is still recorded in
-                                ' the database below.
+                                ' A copy failure ends the run in the outer Catch, before the update
+                                ' is recorded in the database below.
                                 File.Copy(s, GlobalDestinationPath & "\" & sList(1), True)
                             Catch ex As Exception
-
+                                Throw
                             End Try
                         Else
                             Try
@@ -658,7 +660,7 @@ Friend Class Frm_LiveUpdate
                                 Try
                                     File.Copy(s, GlobalDestinationPath & "\" & sList(1), True)
                                 Catch ex1 As Exception
-
+                                    Throw
                                 End Try
 
                             End Try
@@ -719,7 +721,7 @@ Friend Class Frm_LiveUpdate
                             Try
                                 File.Copy(s, dpath, True)
                             Catch ex As Exception
-
+                                Throw
                             End Try
 
                         Else
@@ -733,7 +735,7 @@ Friend Class Frm_LiveUpdate
                                 Try
                                     File.Copy(s, dpath, True)
                                 Catch ex1 As Exception
-
+                                    Throw
                                 End Try
                             End Try
                         End If
@@ -769,6 +771,7 @@ Friend Class Frm_LiveUpdate
 
                     ConnectionObj.Close()
                 Catch ex As Exception
+                    ConnectionObj.Close()
                     If parameterstring = "" Then
                         MsgBox(ex.Message, MsgBoxStyle.Information)
                     Else

@@ -60,11 +60,11 @@ Friend Class frmMain
                 Me.objParent = Registry.Users
         End Select
         Try
-            ' A missing key leaves objSubkey as Nothing, so GetValueNames throws. The message goes
-            ' to ErrInfo, and the function returns whatever sAns already holds.
+            ' A missing key leaves objSubkey as Nothing, so no value is read, and the function
+            ' returns whatever sAns already holds.
             objSubkey = Me.objParent.OpenSubKey(Key)
-            Dim skeyOs() As String = objSubkey.GetValueNames()
             If Not objSubkey Is Nothing Then
+                Dim skeyOs() As String = objSubkey.GetValueNames()
                 sAns = CStr(objSubkey.GetValue(skeyOs(0), Value))
             End If
         Catch exErr As Exception
@@ -232,7 +232,7 @@ StartHere:
 
 
             If parameterstring = "" Then
-                If Information.IsDBNull(Trim(FullPath)) = False Then
+                If spartstr.Trim() <> "" Then
                     Text1.Text = "The current version of " & Trim(ProductName1) & " Found in = " & FullPath
                 Else
                     Text1.Text = "Could not locate the current version of " & Trim(ProductName1) & " " & CStr(2025) & " on the system. Use manual method to update."
@@ -252,7 +252,8 @@ StartHere:
             End If
         End Try
 
-        If Text1.Text.Trim() = "" Then
+        ' Silent runs leave Text1 empty, so PathNotFound keeps the scan to one pass.
+        If Text1.Text.Trim() = "" And PathNotFound = False Then
             Dim drc As System.IO.DriveInfo() = System.IO.DriveInfo.GetDrives()
             ' The first drive that has the folder wins, and the remaining drives are not checked.
             For Each d As System.IO.DriveInfo In drc
@@ -291,11 +292,11 @@ StartHere:
                 Me.objParent = Registry.Users
         End Select
         Try
-            ' The same rule applies here: a missing key ends in the Catch, and the shared field
-            ' sAns is returned unchanged.
+            ' The same rule applies here: with a missing key the shared field sAns is returned
+            ' unchanged.
             objSubkey = Me.objParent.OpenSubKey(Key)
-            Dim skeyOs() As String = objSubkey.GetValueNames()
             If Not objSubkey Is Nothing Then
+                Dim skeyOs() As String = objSubkey.GetValueNames()
                 sAns = CStr(objSubkey.GetValue(slocation, ""))
             End If
         Catch exErr As Exception

@@ -5,6 +5,8 @@ Public Class UpdateTests
     <Fact>
     Public Sub NextListsTheNewUpdatesOfTheServicePack()
         Using m As New Machine()
+            ' The list file ends with a line break, as text files do.
+            IO.File.AppendAllText(Path.Combine(m.App, "Updates", "Base2012eTDSVer.txt"), vbCrLf)
             m.Run("frmMain.Command2,Frm_LiveUpdate.CmdNext,Frm_LiveUpdate.ListView_Ver?,Frm_LiveUpdate.Label2?,Frm_LiveUpdate._Label1_1?,Frm_LiveUpdate.CmdBack?,Frm_LiveUpdate.CmdNext?,quit")
             Assert.Contains("Frm_LiveUpdate.ListView_Ver=Enabled Update 2600|eTDS Returns 2025;Update 2601|Form 16 changes for FY 2025-26;Update 2602|Challan import from OLTAS" & vbLf, m.Output)
             Assert.Contains("Frm_LiveUpdate.Label2=Enabled Version(s) in current service pack : - 2601 to 2602 ", m.Output)
@@ -64,6 +66,20 @@ Public Class UpdateTests
             Assert.Equal(0, m.ExitCode)
             AssertApplied(m)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnUpdateWhoseFileCannotBeCopiedIsNotRecorded()
+        For Each missing In {"2601/bin/Debug/eTDSUtility.exe", "2602/bin/Debug/Templates/Challan.txt"}
+            Using m As New Machine()
+                Dim source = Path.Combine(m.App, "Updates", "VerUpdate", missing)
+                IO.File.Delete(source)
+                m.Run("frmMain.Command2,Frm_LiveUpdate.CmdNext,Frm_LiveUpdate.CmdNext,Frm_LiveUpdate.CmdExit")
+                Assert.Contains("MsgBox: Could not find file """ & source & """", m.Output)
+                Assert.DoesNotContain("Updated successfully", m.Output)
+                Assert.Equal(If(missing.StartsWith("2601"), "2600", "2600;2601"), m.Sql("SELECT LiveUpdateNo FROM etdsLiveUpdate ORDER BY LiveUpdateNo"))
+            End Using
+        Next
     End Sub
 
     <Fact>
