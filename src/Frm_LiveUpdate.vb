@@ -81,7 +81,7 @@ Friend Class Frm_LiveUpdate
 
 
             End If
-            If pro.ProcessName.ToLower.ToLower.Contains("etds2012_c") Then
+            If pro.ProcessName.ToLower.Contains("etds2012_c") Then
 
 
                 Try
@@ -93,7 +93,7 @@ Friend Class Frm_LiveUpdate
 
             End If
 
-            If pro.ProcessName.ToLower.ToLower.Contains("etdsliveupdate") Then
+            If pro.ProcessName.ToLower.Contains("etdsliveupdate") Then
 
 
                 Try
@@ -104,7 +104,7 @@ Friend Class Frm_LiveUpdate
 
             End If
 
-            If pro.ProcessName.ToLower.ToLower.Contains("etdsliveupdatepop") Then
+            If pro.ProcessName.ToLower.Contains("etdsliveupdatepop") Then
 
 
                 Try
@@ -248,9 +248,8 @@ Friend Class Frm_LiveUpdate
             End If
 
             Call ListView_Ver.Items.Clear()
-            Dim qdt As OleDbDataAdapter = New OleDbDataAdapter()
             ' tachk is an Integer, so it goes into the SQL text as a plain number.
-            qdt = New OleDbDataAdapter("SELECT * From etdsLiveUpdate WHERE LiveUpdateNo >= " & tachk & " ORDER BY LiveUpdateNo", conn)
+            Dim qdt As OleDbDataAdapter = New OleDbDataAdapter("SELECT * From etdsLiveUpdate WHERE LiveUpdateNo >= " & tachk & " ORDER BY LiveUpdateNo", conn)
             Dim tablewq As DataTable = New DataTable
             qdt.Fill(tablewq)
 
@@ -324,8 +323,6 @@ Friend Class Frm_LiveUpdate
                 _Label1_2.Text = "Click Next to download new updates."
 
             Case 3 ' Downloading and installing
-                ProgressBar1.Visible = True
-
                 CmdNext.Enabled = False
                 CmdBack.Enabled = False
                 CmdExit.Text = "Cancel"
@@ -388,7 +385,6 @@ Friend Class Frm_LiveUpdate
 
         Dim connectString As String
         Dim lstItemX As ListViewItem
-        Dim ssql As String
         Dim sCurVerString() As String
         Dim iTemp As Short
         Dim bNewUpdAvail As Boolean
@@ -416,8 +412,6 @@ Friend Class Frm_LiveUpdate
 
             conn = New System.Data.OleDb.OleDbConnection(connectString)
             conn.Open()
-
-            ssql = ""
 
             bNewUpdAvail = False
             Dim srfile As String
@@ -458,8 +452,7 @@ Friend Class Frm_LiveUpdate
                     sCurVerList(iTemp) = Mid(sCurVerString(iTemp), 1, InStr(1, sCurVerString(iTemp), ";") - 1)
                     sCurVerDesc(iTemp) = Mid(sCurVerString(iTemp), InStr(1, sCurVerString(iTemp), ";") + 1)
                     sCurVerState(iTemp) = 0
-                    Dim qdt As OleDbDataAdapter = New OleDbDataAdapter()
-                    qdt = New OleDbDataAdapter("SELECT max(LiveUpdateNo) From etdsLiveUpdate ", conn)
+                    Dim qdt As OleDbDataAdapter = New OleDbDataAdapter("SELECT max(LiveUpdateNo) From etdsLiveUpdate ", conn)
                     ' Fill appends a row on every pass, but only Rows(0) is read, so the value
                     ' stays the first result.
                     qdt.Fill(dt)
@@ -489,9 +482,8 @@ Friend Class Frm_LiveUpdate
                         sCurVerList(iTemp) = Mid(sCurVerString(iTemp), 1, InStr(1, sCurVerString(iTemp), ";") - 1)
                         sCurVerDesc(iTemp) = Mid(sCurVerString(iTemp), InStr(1, sCurVerString(iTemp), ";") + 1)
                         sCurVerState(iTemp) = 0
-                        Dim qdt As OleDbDataAdapter = New OleDbDataAdapter()
                         dt = New DataTable
-                        qdt = New OleDbDataAdapter("SELECT * From etdsLiveUpdate where LiveUpdateNo = ?", conn)
+                        Dim qdt As OleDbDataAdapter = New OleDbDataAdapter("SELECT * From etdsLiveUpdate where LiveUpdateNo = ?", conn)
                         ' OLE DB binds "?" placeholders by position, not by name.
                         qdt.SelectCommand.Parameters.AddWithValue("@LiveUpdateNo", sCurVerList(iTemp))
                         qdt.Fill(dt)
@@ -551,7 +543,7 @@ Friend Class Frm_LiveUpdate
     ''' copies files and rewrites the matching etdsLiveUpdate rows. It ends the process when done.
     ''' </summary>
     Private Sub DownLoadUpdates()
-        Dim fpath, dpath, spath As String
+        Dim fpath, dpath As String
         Dim sglobalSourcePath As String = GlobalSourcePath
         Dim difi As New IO.DirectoryInfo(sglobalSourcePath)
         Dim folders() As IO.DirectoryInfo = Nothing
@@ -559,13 +551,11 @@ Friend Class Frm_LiveUpdate
 
 
         Dim s As String
-        Dim d As String
         Dim configFile As String
         Dim xmldoc As New XmlDocument
         ProgressBar1.Step = 1
         ProgressBar1.Maximum = 200
         Dim connectString As String
-        Dim path As String
         Dim command As OleDbCommand
         Dim enumValue As String
         Try
@@ -692,7 +682,7 @@ Friend Class Frm_LiveUpdate
                     ' An entry is applied only when both its source and its destination are given.
                     If node.Attributes("SourceDirectory").Value <> "" And node.Attributes("DestinationDirectory").Value <> "" Then
                         s = node.Attributes("SourceDirectory").Value
-                        s = My.Application.Info.DirectoryPath.ToString() & s
+                        s = My.Application.Info.DirectoryPath & s
                         dpath = node.Attributes("DestinationDirectory").Value
                         dpath = GlobalDestinationPath & dpath
                         If Not Directory.Exists(System.IO.Path.GetDirectoryName(dpath)) Then
@@ -779,7 +769,7 @@ Friend Class Frm_LiveUpdate
                     End If
                 End Try
             Next
-            ProgressBar1.Value = 200
+            ProgressBar1.Value = ProgressBar1.Maximum
             If parameterstring = "" Then
                 MessageBox.Show("Updated successfully. Application will start automatically.")
             End If

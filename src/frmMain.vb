@@ -132,16 +132,10 @@ Friend Class frmMain
             Me.Visible = False
             Command2.Enabled = False
             cmdBrows.Enabled = False
-            Dim g_Path As String
-            Dim g_Path1 As String
             Dim g_PathArray() As String
 
             ' Replace with CompareMethod.Text ignores case and removes every occurrence of the exe
             ' name, not just the trailing one.
-            g_Path1 = Trim(Replace(FullPath, EXEName, "", 1, -1, CompareMethod.Text))
-            g_Path1 = Trim(Replace(g_Path1, NewExeName, "", 1, -1, CompareMethod.Text))
-
-            g_Path = Trim(My.Application.Info.DirectoryPath) & "\Updates\"
             GlobalDataBasePath = Trim(Replace(FullPath, EXEName, "", 1, -1, CompareMethod.Text)) & "ValrelixeData\"
             ' Everything from the first "\bin" onward is dropped. For example, "C:\App\bin\Debug\"
             ' gives "C:\App" as the destination.
@@ -235,7 +229,7 @@ StartHere:
                 If spartstr.Trim() <> "" Then
                     Text1.Text = "The current version of " & Trim(ProductName1) & " Found in = " & FullPath
                 Else
-                    Text1.Text = "Could not locate the current version of " & Trim(ProductName1) & " " & CStr(2025) & " on the system. Use manual method to update."
+                    Text1.Text = "Could not locate the current version of " & Trim(ProductName1) & " 2025 on the system. Use manual method to update."
                 End If
             Else
 
@@ -258,8 +252,7 @@ StartHere:
             ' The first drive that has the folder wins, and the remaining drives are not checked.
             For Each d As System.IO.DriveInfo In drc
                 Dim ppth As String = d.RootDirectory.ToString() & "\Program Files (x86)\Valrelix\eTDSReturns2012\bin\Debug"
-                Dim fpath = System.IO.Directory.Exists(ppth)
-                If fpath = True Then
+                If System.IO.Directory.Exists(ppth) Then
                     PathNotFound = True
                     FullPath = Replace(ppth, "bin\Debug", "")
                     If parameterstring <> "" Then
@@ -296,7 +289,6 @@ StartHere:
             ' unchanged.
             objSubkey = Me.objParent.OpenSubKey(Key)
             If Not objSubkey Is Nothing Then
-                Dim skeyOs() As String = objSubkey.GetValueNames()
                 sAns = CStr(objSubkey.GetValue(slocation, ""))
             End If
         Catch exErr As Exception
@@ -319,7 +311,7 @@ StartHere:
                 Dim startInfo As ProcessStartInfo = New ProcessStartInfo
                 startInfo.FileName = sourcePath & "\eTDS2021SyncService.exe"
                 startInfo.Arguments = "-uninstall"
-                Dim rrrr As Process = Process.Start(startInfo)
+                Process.Start(startInfo)
             End If
         Catch ex As Exception
 
