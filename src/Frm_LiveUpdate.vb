@@ -181,14 +181,14 @@ Friend Class Frm_LiveUpdate
             bExitFlag = False
 
             ibtnState = 0
-            Dim minBaseVersion As OleDbCommand = New OleDbCommand("SELECT max(CurVer) From BaseVersion ", conn)
+            Dim baseVersionCommand As OleDbCommand = New OleDbCommand("SELECT max(CurVer) From BaseVersion ", conn)
             ' An empty BaseVersion table gives DBNull, and CInt throws, which lands in the Catch.
-            Dim tachk = CInt(minBaseVersion.ExecuteScalar)
+            Dim baseVersion = CInt(baseVersionCommand.ExecuteScalar)
             ' Each listed base version below 2600 shows a message (interactive only) and ends. Any
             ' other value below 2600 falls through and continues.
-            If tachk < 2600 Then
+            If baseVersion < 2600 Then
 
-                Select Case tachk
+                Select Case baseVersion
                     Case 2500
                         If parameterstring = "" Then
                             MsgBox("Unable to update ETDS-2024. Please upgrade into ETDS-2025.", MsgBoxStyle.Information)
@@ -248,20 +248,20 @@ Friend Class Frm_LiveUpdate
             End If
 
             Call ListView_Ver.Items.Clear()
-            ' tachk is an Integer, so it goes into the SQL text as a plain number.
-            Dim qdt As OleDbDataAdapter = New OleDbDataAdapter("SELECT * From etdsLiveUpdate WHERE LiveUpdateNo >= " & tachk & " ORDER BY LiveUpdateNo", conn)
-            Dim tablewq As DataTable = New DataTable
-            qdt.Fill(tablewq)
+            ' baseVersion is an Integer, so it goes into the SQL text as a plain number.
+            Dim qdt As OleDbDataAdapter = New OleDbDataAdapter("SELECT * From etdsLiveUpdate WHERE LiveUpdateNo >= " & baseVersion & " ORDER BY LiveUpdateNo", conn)
+            Dim installedUpdates As DataTable = New DataTable
+            qdt.Fill(installedUpdates)
 
-            If tablewq.Rows.Count > 0 Then
-                For iIndex = 0 To tablewq.Rows.Count - 1
+            If installedUpdates.Rows.Count > 0 Then
+                For iIndex = 0 To installedUpdates.Rows.Count - 1
                     ' Image index 2 marks installed updates. Entries added by CheckForNewUpdates
                     ' use index 3.
-                    lstItemX = ListView_Ver.Items.Add("Update " & Trim(tablewq.Rows(iIndex)("LiveUpdateNo")), 2)
+                    lstItemX = ListView_Ver.Items.Add("Update " & Trim(installedUpdates.Rows(iIndex)("LiveUpdateNo")), 2)
                     If lstItemX.SubItems.Count > 1 Then
-                        lstItemX.SubItems(1).Text = Trim(tablewq.Rows(iIndex)("Description"))
+                        lstItemX.SubItems(1).Text = Trim(installedUpdates.Rows(iIndex)("Description"))
                     Else
-                        lstItemX.SubItems.Insert(1, New ListViewItem.ListViewSubItem(Nothing, Trim(tablewq.Rows(iIndex)("Description"))))
+                        lstItemX.SubItems.Insert(1, New ListViewItem.ListViewSubItem(Nothing, Trim(installedUpdates.Rows(iIndex)("Description"))))
                     End If
                 Next
             End If
@@ -270,7 +270,7 @@ Friend Class Frm_LiveUpdate
             If parameterstring = "" Then
                 MsgBox("Unable to find the Application. Please Browse the Application")
             End If
-            vks1 = True
+            ApplicationNotFound = True
             ' Close only asks the form to close. The lines after this Try still run, including the
             ' unattended CmdNext_Click.
             Me.Close()
@@ -544,10 +544,9 @@ Friend Class Frm_LiveUpdate
     ''' </summary>
     Private Sub DownLoadUpdates()
         Dim fpath, dpath As String
-        Dim sglobalSourcePath As String = GlobalSourcePath
-        Dim difi As New IO.DirectoryInfo(sglobalSourcePath)
+        Dim sourceFolder As New IO.DirectoryInfo(GlobalSourcePath)
         Dim folders() As IO.DirectoryInfo = Nothing
-        folders = difi.GetDirectories()
+        folders = sourceFolder.GetDirectories()
 
 
         Dim s As String
@@ -557,7 +556,7 @@ Friend Class Frm_LiveUpdate
         ProgressBar1.Maximum = 200
         Dim connectString As String
         Dim command As OleDbCommand
-        Dim enumValue As String
+        Dim lastUpdateNo As String
         Try
             connectString = ""
             Dim path1 = Trim(Replace(FullPath, EXEName, "", 1, -1, CompareMethod.Text))
@@ -580,16 +579,16 @@ Friend Class Frm_LiveUpdate
             command = New OleDbCommand("select max(LiveUpdateNo) from etdsLiveUpdate", connection)
             connection.Open()
 
-            enumValue = command.ExecuteScalar
+            lastUpdateNo = command.ExecuteScalar
             connection.Close()
             ' Folders are applied in name (version) order, since the listing's own order is not defined.
-            For Each folder As String In My.Computer.FileSystem.GetDirectories(sglobalSourcePath).OrderBy(Function(f) f, StringComparer.Ordinal)
+            For Each folder As String In My.Computer.FileSystem.GetDirectories(GlobalSourcePath).OrderBy(Function(f) f, StringComparer.Ordinal)
                 fpath = folder
                 configFile = fpath & "\eTDSLiveUpdate.xml"
-                Dim difiList As New IO.DirectoryInfo(folder)
+                Dim folderInfo As New IO.DirectoryInfo(folder)
                 ' Both sides are strings. With the installed maximum "2603", folder "2602" is
                 ' skipped and "2603" is applied again.
-                If enumValue > difiList.Name Then
+                If lastUpdateNo > folderInfo.Name Then
                     Continue For
                 End If
 
@@ -602,9 +601,9 @@ Friend Class Frm_LiveUpdate
                         Directory.CreateDirectory(Mid(fpath, 1, InStr(fpath, ":", CompareMethod.Text)) & node.Attributes("DirectoryPath").Value)
                     End If
                 Next
-                Dim nodeList1 As XmlNodeList = xmldoc.SelectNodes("BaseVersion/ProductName/VersionNumber/PerformAction/ExeFile/Exe")
+                Dim exeNodes As XmlNodeList = xmldoc.SelectNodes("BaseVersion/ProductName/VersionNumber/PerformAction/ExeFile/Exe")
 
-                For Each node As XmlNode In nodeList1
+                For Each node As XmlNode In exeNodes
                     ' The bar wraps to 1 after 200 steps, so it shows activity, not a fraction
                     ' done.
                     If ProgressBar1.Value < ProgressBar1.Maximum Then
@@ -618,10 +617,10 @@ Friend Class Frm_LiveUpdate
                         s = node.Attributes("SourceDirectory").Value
                         s = My.Application.Info.DirectoryPath & s
                         Dim sList(), dataSVersion As String
-                        Dim nodeListnew As XmlNodeList = xmldoc.SelectNodes("BaseVersion/ProductName/VersionNumber")
+                        Dim versionNodes As XmlNodeList = xmldoc.SelectNodes("BaseVersion/ProductName/VersionNumber")
                         dataSVersion = ""
                         ' The ID of the last VersionNumber node is used to cut the source path.
-                        For Each node1 As XmlNode In nodeListnew
+                        For Each node1 As XmlNode In versionNodes
                             dataSVersion = node1.Attributes("ID").Value
                         Next
                         ' Keeps the path after "<ID>\". For ID 2604 and
@@ -640,10 +639,10 @@ Friend Class Frm_LiveUpdate
                             End Try
                         Else
                             Try
-                                Dim fsle As FileInfo = New FileInfo(GlobalDestinationPath & "\" & sList(1))
+                                Dim destinationFile As FileInfo = New FileInfo(GlobalDestinationPath & "\" & sList(1))
                                 ' Clearing the attributes removes read-only so that Delete can
                                 ' succeed. If any step fails, one more overwrite copy is tried.
-                                fsle.Attributes = FileAttributes.Normal
+                                destinationFile.Attributes = FileAttributes.Normal
                                 File.Delete(GlobalDestinationPath & "\" & sList(1))
                                 File.Copy(s, GlobalDestinationPath & "\" & sList(1), True)
                             Catch ex As Exception
@@ -669,8 +668,8 @@ Friend Class Frm_LiveUpdate
 
                 Next
 
-                Dim nodeList2 As XmlNodeList = xmldoc.SelectNodes("BaseVersion/ProductName/VersionNumber/PerformAction/File/FileSpecifications")
-                For Each node As XmlNode In nodeList2
+                Dim fileNodes As XmlNodeList = xmldoc.SelectNodes("BaseVersion/ProductName/VersionNumber/PerformAction/File/FileSpecifications")
+                For Each node As XmlNode In fileNodes
 
                     If ProgressBar1.Value < ProgressBar1.Maximum Then
                         ProgressBar1.Value = ProgressBar1.Value + 1
@@ -740,8 +739,8 @@ Friend Class Frm_LiveUpdate
                 Try
                     ConnectionObj = New OleDbConnection(connectString)
                     ConnectionObj.Open()
-                    Dim newnodeList3 As XmlNodeList = xmldoc.SelectNodes("BaseVersion/ProductName/VersionNumber")
-                    For Each node As XmlNode In newnodeList3
+                    Dim versionNodes As XmlNodeList = xmldoc.SelectNodes("BaseVersion/ProductName/VersionNumber")
+                    For Each node As XmlNode In versionNodes
                         ' Delete before insert keeps one row per ID when a folder is applied
                         ' again.
                         OleDbCmd = New OleDbCommand("Delete from etdsLiveUpdate where LiveUpdateNo=?", ConnectionObj)

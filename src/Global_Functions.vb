@@ -13,7 +13,8 @@ Module Global_Functions
     Public GlobalDataBasePath As String
     Public GlobalDestinationPath As String
     Public GlobalSourcePath As String
-    Public vks1 As Boolean
+    ''' <summary>Set when the wizard cannot open the main application's database.</summary>
+    Public ApplicationNotFound As Boolean
 
     ''' <summary>The key under which the main application encrypts its connection string.</summary>
     Friend Const CipherKey As String = "Valrelix eTDS Returns 2012"

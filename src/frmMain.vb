@@ -196,17 +196,16 @@ StartHere:
             ' The 64-bit uninstall key is read first. The Wow6432Node key is read only when that
             ' gives nothing, since that is where a 32-bit install is recorded.
             If PathNotFound = False Then
-                Dim key2 As String = "SOFTWARE\Microsoft\Windows\CurrentVersion\Uninstall\{08AAA9D4-1C22-4D62-BAC7-F53A587DD8A5}"
+                Dim uninstallKey As String = "SOFTWARE\Microsoft\Windows\CurrentVersion\Uninstall\{08AAA9D4-1C22-4D62-BAC7-F53A587DD8A5}"
 
                 Dim regValueName As String = "InstallLocation"
                 Dim stdValue1 As String = ""
-                FullPath = RegValueNew(Microsoft.Win32.RegistryHive.LocalMachine, key2, regValueName, stdValue1)
+                FullPath = RegValueNew(Microsoft.Win32.RegistryHive.LocalMachine, uninstallKey, regValueName, stdValue1)
                 If FullPath = "" Or FullPath Is Nothing Then
-                    Dim key22 As String = "SOFTWARE\Wow6432Node\Microsoft\Windows\CurrentVersion\Uninstall\{08AAA9D4-1C22-4D62-BAC7-F53A587DD8A5}"
+                    Dim wowUninstallKey As String = "SOFTWARE\Wow6432Node\Microsoft\Windows\CurrentVersion\Uninstall\{08AAA9D4-1C22-4D62-BAC7-F53A587DD8A5}"
 
-                    Dim regValueName2 As String = "InstallLocation"
                     Dim stdValue2 As String = ""
-                    FullPath = RegValueNew(Microsoft.Win32.RegistryHive.LocalMachine, key22, regValueName2, stdValue2)
+                    FullPath = RegValueNew(Microsoft.Win32.RegistryHive.LocalMachine, wowUninstallKey, regValueName, stdValue2)
                 End If
 
             End If
@@ -214,19 +213,19 @@ StartHere:
             ' With an empty FullPath, LastIndexOf returns -1 and Substring(0, 0) gives "", so the
             ' path from the command line is used instead. For "C:\App\eTDS2012.exe" the kept part
             ' is "C:\App\".
-            Dim slastIndex As Integer = FullPath.LastIndexOf("\")
-            Dim spartstr = FullPath.Substring(0, slastIndex + 1)
-            If spartstr.Trim() = "" Then
-                spartstr = parameterstring
-                FullPath = spartstr & "\eTDS2012.exe"
+            Dim lastSlashIndex As Integer = FullPath.LastIndexOf("\")
+            Dim installFolder = FullPath.Substring(0, lastSlashIndex + 1)
+            If installFolder.Trim() = "" Then
+                installFolder = parameterstring
+                FullPath = installFolder & "\eTDS2012.exe"
             Else
-                FullPath = spartstr & "bin\Debug\eTDS2012.exe"
+                FullPath = installFolder & "bin\Debug\eTDS2012.exe"
 
             End If
 
 
             If parameterstring = "" Then
-                If spartstr.Trim() <> "" Then
+                If installFolder.Trim() <> "" Then
                     Text1.Text = "The current version of " & Trim(ProductName1) & " Found in = " & FullPath
                 Else
                     Text1.Text = "Could not locate the current version of " & Trim(ProductName1) & " 2025 on the system. Use manual method to update."
@@ -248,15 +247,15 @@ StartHere:
 
         ' Silent runs leave Text1 empty, so PathNotFound keeps the scan to one pass.
         If Text1.Text.Trim() = "" And PathNotFound = False Then
-            Dim drc As System.IO.DriveInfo() = System.IO.DriveInfo.GetDrives()
+            Dim drives As System.IO.DriveInfo() = System.IO.DriveInfo.GetDrives()
             ' The first drive that has the folder wins, and the remaining drives are not checked.
-            For Each d As System.IO.DriveInfo In drc
-                Dim ppth As String = d.RootDirectory.ToString() & "\Program Files (x86)\Valrelix\eTDSReturns2012\bin\Debug"
-                If System.IO.Directory.Exists(ppth) Then
+            For Each d As System.IO.DriveInfo In drives
+                Dim defaultFolder As String = d.RootDirectory.ToString() & "\Program Files (x86)\Valrelix\eTDSReturns2012\bin\Debug"
+                If System.IO.Directory.Exists(defaultFolder) Then
                     PathNotFound = True
-                    FullPath = Replace(ppth, "bin\Debug", "")
+                    FullPath = Replace(defaultFolder, "bin\Debug", "")
                     If parameterstring <> "" Then
-                        parameterstring = ppth
+                        parameterstring = defaultFolder
                     End If
                     GoTo StartHere
                 End If
